@@ -1,0 +1,35 @@
+Imports System.Windows.Forms
+
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmLog
+    Inherits System.Windows.Forms.Form
+
+    Private Sub InitializeComponent()
+        Me.txt_Log = New System.Windows.Forms.RichTextBox()
+        Me.SuspendLayout()
+        '
+        'txt_Log
+        '
+        Me.txt_Log.BackColor = System.Drawing.Color.Black
+        Me.txt_Log.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.txt_Log.ForeColor = System.Drawing.Color.Lime
+        Me.txt_Log.Location = New System.Drawing.Point(12, 12)
+        Me.txt_Log.Name = "txt_Log"
+        Me.txt_Log.ReadOnly = True
+        Me.txt_Log.Size = New System.Drawing.Size(677, 439)
+        Me.txt_Log.TabIndex = 0
+        Me.txt_Log.Text = ""
+        '
+        'frmLog
+        '
+        Me.ClientSize = New System.Drawing.Size(704, 463)
+        Me.Controls.Add(Me.txt_Log)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
+        Me.Name = "frmLog"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.ResumeLayout(False)
+
+    End Sub
+
+    Friend WithEvents txt_Log As RichTextBox
+End Class

@@ -1,0 +1,12 @@
+''' <summary>
+''' Shows the processing log; the text box is read-only for users.
+''' </summary>
+Public Class frmLog
+
+    Public Sub New()
+    End Sub
+
+    Private Sub frmLog_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+
+    End Sub
+End Class
