@@ -7,5 +7,6 @@ Public Class ConfigurarAcceso
     Inherits MetroForm
 
     Public Sub New()
+        InitializeComponent()
     End Sub
 End Class

@@ -45,7 +45,7 @@ Public Class PendientesDeRespuesta
         ' The checkbox column is added only on the first load and before the DataSource is set, so
         ' it stays at index 0. The marking and selection code reads Cells(0) as the tick box.
         If Instanciacion Then CargarCheckboxColumn(dgvPendientesRespuesta)
-        If tipoBase = Utils.TipoBase.FIREBIRD Then
+        If tipoBase = Utils.TipoBase.SqlServer Then
             ' The date range is passed empty. The date boxes are hidden, so the only filter is the
             ' document type.
             dgvPendientesRespuesta.DataSource = Consultas.GetPendientesDeRespuesta_F(cbTipoComprobante_resp.Text.Trim, "", "")
@@ -58,7 +58,7 @@ Public Class PendientesDeRespuesta
 
     Sub cargarPendientesDeEnvio()
         If Instanciacion Then CargarCheckboxColumn(dgvPendientesEnvio)
-        If tipoBase = Utils.TipoBase.FIREBIRD Then
+        If tipoBase = Utils.TipoBase.SqlServer Then
             dgvPendientesEnvio.DataSource = Consultas.GetPendientesDeEnvio_F(cbTipoComprobante_env.Text.Trim, "", "")
         Else
             dgvPendientesEnvio.DataSource = Consultas.GetPendientesDeEnvio_OR_F(cbTipoComprobante_env.Text.Trim, "", "")

@@ -39,33 +39,33 @@ Public Class Procesos
         Try
 
             Select Case responseType
-                Case Utils.ResponseTypes.EnvioDE
+                Case Utils.ResponseTypes.EnvioDeResponse
                     Dim aux = JsonConvert.DeserializeObject(Of List(Of Esquemas.EnvioDEresponse))(mensaje)
                     response.Append(String.Format("Numero de Comprobante: {0}, estado: {1}", aux(0).numeroComprobante, aux(0).estado) & vbNewLine)
                     response.Append(String.Format("Respuesta: {0}", aux(0).descripcionResultado) & vbNewLine)
 
 
-                Case Utils.ResponseTypes.Consulta
+                Case Utils.ResponseTypes.ConsultasResponse
                     Dim aux = JsonConvert.DeserializeObject(Of Esquemas.ConsultasResponse)(mensaje)
                     response.Append(String.Format("Numero de Comprobante: {0}, estado: {1}", aux.dE_List(0).numeroComprobante, aux.dE_List(0).estado) & vbNewLine)
                     response.Append(String.Format("Respuesta: {0}", aux.dE_List(0).descripcionResultado) & vbNewLine)
 
-                Case Utils.ResponseTypes.Cancelacion
+                Case Utils.ResponseTypes.CancelacionResponse
                     Dim aux = JsonConvert.DeserializeObject(Of List(Of Esquemas.CancelacionResponse))(mensaje)
                     response.Append(String.Format("Numero de Comprobante: {0}, estado del comprobante: {1}", aux(0).numeroComprobante, aux(0).estado) & vbNewLine)
                     response.Append(String.Format("Respuesta: {0}", aux(0).descripcionResultado) & vbNewLine)
 
-                Case Utils.ResponseTypes.Inutilizacion
+                Case Utils.ResponseTypes.InutilizacionResponse
                     Dim aux = JsonConvert.DeserializeObject(Of List(Of Esquemas.InutilizacionResponse))(mensaje)
                     response.Append(String.Format("Numero de Comprobante: {0}, estado del comprobante: {1}", aux(0).numeroComprobante, aux(0).estado) & vbNewLine)
                     response.Append(String.Format("Respuesta: {0}", aux(0).descripcionResultado) & vbNewLine)
 
                 ' The status-only cases return just the state text so callers can compare it.
-                Case Utils.ResponseTypes.EstadoEnvioDE
+                Case Utils.ResponseTypes.EnvioDeResponse_estado
                     Dim aux = JsonConvert.DeserializeObject(Of List(Of Esquemas.EnvioDEresponse))(mensaje)
                     response.Append(String.Format("{0}", aux(0).estado))
 
-                Case Utils.ResponseTypes.EstadoConsulta
+                Case Utils.ResponseTypes.ConsultasResponse_estado
                     Dim aux = JsonConvert.DeserializeObject(Of Esquemas.ConsultasResponse)(mensaje)
                     response.Append(String.Format("{0}", aux.dE_List(0).estado) & vbNewLine)
 
@@ -93,7 +93,7 @@ Public Class Procesos
             resultado = ex.Message
         End Try
         response.Append(vbNewLine & "Cancelacion: " & CDC & vbNewLine)
-        response.Append(GetResponseMessage(resultado, Utils.ResponseTypes.Cancelacion))
+        response.Append(GetResponseMessage(resultado, Utils.ResponseTypes.CancelacionResponse))
         Return response.ToString
     End Function
 
@@ -117,7 +117,7 @@ Public Class Procesos
             resultado = ex.Message
         End Try
         response.Append(vbNewLine & "Inutilizacion: " & numeroComprobante & " timbrado: " & timbrado & vbNewLine)
-        response.Append(GetResponseMessage(resultado, Utils.ResponseTypes.Inutilizacion))
+        response.Append(GetResponseMessage(resultado, Utils.ResponseTypes.InutilizacionResponse))
         Return response.ToString
     End Function
 
@@ -142,7 +142,7 @@ Public Class Procesos
     Public Sub CargarHashTable(tipoMovimiento As String, codigo As String, mensaje As String) Handles Me.CargarHT
 
         ' Only documents whose consulted state reads as rejected are queued for resending.
-        If GetResponseMessage(mensaje, Utils.ResponseTypes.EstadoConsulta).ToLower = "rechazado" Then
+        If GetResponseMessage(mensaje, Utils.ResponseTypes.ConsultasResponse_estado).ToLower = "rechazado" Then
             Dim aux As Utils.MovimientosPorTipo
             aux = New Utils.MovimientosPorTipo(tipoMovimiento, codigo)
             ' Hashtable.Add throws on a duplicate key. Catching it keeps a document that is
@@ -183,7 +183,7 @@ Public Class Procesos
                     aux = ex.Message
                 End Try
                 response.Append("" & vbNewLine & "Consulta de Respuesta: " & row("TIPOMOVIMIENTO") & " - " & row("CODIGO") & vbNewLine)
-                response.Append(GetResponseMessage(aux, Utils.ResponseTypes.Consulta))
+                response.Append(GetResponseMessage(aux, Utils.ResponseTypes.ConsultasResponse))
                 enviarRespuesta(response.ToString)
             Next
         End If
@@ -225,7 +225,7 @@ Public Class Procesos
         End Try
 
         response.Append("" & vbNewLine & "Consulta de Respuesta: " + tipoMovimiento + " - " + codigo + vbNewLine)
-        response.Append(GetResponseMessage(resultado, Utils.ResponseTypes.Consulta))
+        response.Append(GetResponseMessage(resultado, Utils.ResponseTypes.ConsultasResponse))
 
         ' Passes the raw reply rather than the formatted text, because the handler parses the
         ' state itself. The handler runs before this method returns.
@@ -249,7 +249,7 @@ Public Class Procesos
                     aux = ex.Message
                 End Try
                 response.Append("" & vbNewLine & "EnvioDE: " & row("TIPOMOVIMIENTO") & " - " & row("CODIGO") & vbNewLine)
-                response.Append(GetResponseMessage(aux, Utils.ResponseTypes.EnvioDE))
+                response.Append(GetResponseMessage(aux, Utils.ResponseTypes.EnvioDeResponse))
                 enviarRespuesta(response.ToString)
             Next
         End If
@@ -285,7 +285,7 @@ Public Class Procesos
             Dim url As String = funcion.ExecuteScalar("SELECT URL_API FROM VENTASCONFIG")
             Dim _HttpClient As HttpClient = New System.Net.Http.HttpClient
             Dim _client As FE.Client = New FE.Client(url, _HttpClient)
-            Dim value_ As List(Of FE.DE)
+            Dim value_ As List(Of Esquemas.DEList)
             ' The type is compared in upper case, so "Factura" and "FACTURA" both match. Any other
             ' type sends no query.
             If tipocomprobante.ToUpper = "FACTURA" Then
@@ -312,7 +312,7 @@ Public Class Procesos
             resultado = ex.Message
         End Try
         response.Append("" & vbNewLine & "EnvioDE: " + tipoMovimiento + " - " + codigo + vbNewLine)
-        response.Append(GetResponseMessage(resultado, Utils.ResponseTypes.EnvioDE))
+        response.Append(GetResponseMessage(resultado, Utils.ResponseTypes.EnvioDeResponse))
         Return response.ToString
     End Function
 

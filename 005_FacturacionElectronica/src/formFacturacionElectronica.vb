@@ -177,7 +177,8 @@ Public Class formFacturacionElectronica
     End Sub
 
     Private Sub AccesoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AccesoToolStripMenuItem.Click
-
+        Dim frm As New ConfigurarAcceso
+        AbreForm(frm)
     End Sub
 
     Private Sub btn_consultaAutomatica_Click(sender As Object, e As EventArgs) Handles btn_consultaAutomatica.Click
@@ -231,7 +232,7 @@ Public Class formFacturacionElectronica
                 Try
                     ' The endpoint name ends with the row's TIPOMOVIMIENTO, so a value "X" calls
                     ' "api/Consultas/ConsultarX".
-                    respuesta = Await Procesos.GetResponseMessageAsync(Await api.Get_ConsultasAsync("api/Consultas/Consultar" + row("TIPOMOVIMIENTO"), row("CODIGO"), 100), Evdevia.Utils.ResponseTypes.Json)
+                    respuesta = Await Procesos.GetResponseMessageAsync(Await api.Get_ConsultasAsync("api/Consultas/Consultar" + row("TIPOMOVIMIENTO"), row("CODIGO"), 100), Evdevia.Utils.ResponseTypes.ConsultasResponse)
                 Catch ex As Exception
                     ' A failure is logged as that row's result, so one bad row does not stop the
                     ' loop.
@@ -253,7 +254,7 @@ Public Class formFacturacionElectronica
                 Dim api As New Ws.ApiCliente
                 Dim respuesta As String
                 Try
-                    respuesta = Await Procesos.GetResponseMessageAsync(Await api.Post_EnvioDEAsync("api/EnvioDE/Procesar" + row("TIPOMOVIMIENTO"), row("CODIGO"), 100, 60), Evdevia.Utils.ResponseTypes.Json)
+                    respuesta = Await Procesos.GetResponseMessageAsync(Await api.Post_EnvioDEAsync("api/EnvioDE/Procesar" + row("TIPOMOVIMIENTO"), row("CODIGO"), 100, 60), Evdevia.Utils.ResponseTypes.EnvioDeResponse)
                 Catch ex As Exception
                     ' Like the response loop, the error text becomes the logged result and the
                     ' loop goes on.

@@ -1,0 +1,16 @@
+#!/usr/bin/env bash
+# Builds every part and runs all tests under Mono, on a virtual display (Xvfb) when there is none.
+# The last line it prints is "N passed, N failed".
+set -uo pipefail
+cd "$(dirname "$0")"
+dotnet build FacturacionElectronica.slnx -nologo -v q || exit 1
+salida=$(mktemp)
+if [ -n "${DISPLAY:-}" ]; then pantalla=(); else pantalla=(xvfb-run -a -s "-screen 0 1280x1024x24"); fi
+"${pantalla[@]}" dotnet test tests/FacturacionElectronica.Tests --no-build -nologo 2>&1 | tee "$salida"
+estado=${PIPESTATUS[0]}
+resumen=$(grep -E "^(Passed|Failed)!" "$salida" | tail -n 1)
+rm -f "$salida"
+aprobados=$(sed -nE 's/.*Passed: *([0-9]+).*/\1/p' <<<"$resumen")
+fallidos=$(sed -nE 's/.*Failed: *([0-9]+),.*/\1/p' <<<"$resumen")
+echo "${aprobados:-0} passed, ${fallidos:-0} failed"
+[ "$estado" -eq 0 ] && [ -n "$resumen" ]
