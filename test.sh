@@ -1,9 +1,13 @@
 #!/usr/bin/env bash
-# Builds every part and runs all tests under Mono, on a virtual display (Xvfb) when there is none.
+# Builds every part, starts the stand-ins of stubs/ and runs all tests under Mono, on a virtual
+# display (Xvfb) when there is none.
 # The last line it prints is "N passed, N failed".
 set -uo pipefail
 cd "$(dirname "$0")"
 dotnet build FacturacionElectronica.slnx -nologo -v q || exit 1
+# The tests' own stand-ins, on ports apart from those of start.sh.
+export TDS_PORT=14331 API_PORT=5081
+source stubs/up.sh tests/FacturacionElectronica.Tests/bin/Debug/net48
 salida=$(mktemp)
 if [ -n "${DISPLAY:-}" ]; then pantalla=(); else pantalla=(xvfb-run -a -s "-screen 0 1280x1024x24"); fi
 "${pantalla[@]}" dotnet test tests/FacturacionElectronica.Tests --no-build -nologo 2>&1 | tee "$salida"

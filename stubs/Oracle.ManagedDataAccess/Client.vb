@@ -1,18 +1,16 @@
 ' Stand-in for Oracle.ManagedDataAccess.Client, whose .NET Framework package is not served here.
 ' It holds only the members the program calls, and hands the SQL, with its ":name" parameters as
 ' written, to SQLite (Mono.Data.Sqlite) on the database file that the connection string's
-' "Data Source" names. SQLite lacks ISNULL, which the program's SQL uses, so it is added here.
+' "Data Source" names. SQLite reads ISNULL as an operator, so the ISNULL(a, b) calls of the
+' program's SQL are handed to it as IFNULL(a, b).
 Imports System.Data
 Imports System.Data.Common
+Imports System.Text.RegularExpressions
 Imports Mono.Data.Sqlite
 
 Namespace Client
     Public Class OracleConnection
         Friend ReadOnly Sqlite As SqliteConnection
-
-        Shared Sub New()
-            SqliteFunction.RegisterFunction(GetType(IsNullFunction))
-        End Sub
 
         Public Sub New(connectionString As String)
             Dim partes As New DbConnectionStringBuilder With {.ConnectionString = connectionString}
@@ -60,7 +58,7 @@ Namespace Client
 
         ''' <summary>The same statement as a SQLite command, with the parameters added so far.</summary>
         Friend Function ParaSqlite() As SqliteCommand
-            Dim comando As New SqliteCommand(sql, connection.Sqlite)
+            Dim comando As New SqliteCommand(Regex.Replace(sql, "\bISNULL\s*\(", "IFNULL(", RegexOptions.IgnoreCase), connection.Sqlite)
             For Each parametro In Parameters
                 comando.Parameters.AddWithValue(parametro.ParameterName, parametro.Value)
             Next
@@ -81,15 +79,5 @@ Namespace Client
     End Class
 
     Public Class OracleTransaction
-    End Class
-
-    ''' <summary>ISNULL(value, replacement), as SQL Server and the program's SQL write it.</summary>
-    <SqliteFunction(Name:="ISNULL", Arguments:=2, FuncType:=FunctionType.Scalar)>
-    Public Class IsNullFunction
-        Inherits SqliteFunction
-
-        Public Overrides Function Invoke(args As Object()) As Object
-            Return If(args(0) Is Nothing OrElse TypeOf args(0) Is DBNull, args(1), args(0))
-        End Function
     End Class
 End Namespace
