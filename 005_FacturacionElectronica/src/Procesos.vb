@@ -67,7 +67,7 @@ Public Class Procesos
 
                 Case Utils.ResponseTypes.ConsultasResponse_estado
                     Dim aux = JsonConvert.DeserializeObject(Of Esquemas.ConsultasResponse)(mensaje)
-                    response.Append(String.Format("{0}", aux.dE_List(0).estado) & vbNewLine)
+                    response.Append(String.Format("{0}", aux.dE_List(0).estado))
 
                 Case Else
 

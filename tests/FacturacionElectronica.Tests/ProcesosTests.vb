@@ -12,6 +12,7 @@ Public Class ProcesosTests
     <InlineData(Utils.ResponseTypes.InutilizacionResponse, "[{""numeroComprobante"":""001-001-0000123"",""estado"":""Inutilizado"",""descripcionResultado"":""Rango inutilizado""}]",
                 "Numero de Comprobante: 001-001-0000123, estado del comprobante: Inutilizado|Respuesta: Rango inutilizado|")>
     <InlineData(Utils.ResponseTypes.EnvioDeResponse_estado, "[{""estado"":""Aprobado""}]", "Aprobado")>
+    <InlineData(Utils.ResponseTypes.ConsultasResponse_estado, "{""dE_List"":[{""estado"":""Rechazado""}]}", "Rechazado")>
     <InlineData(Utils.ResponseTypes.ConsultasResponse, "No se puede conectar con el servidor", "No se puede conectar con el servidor|")>
     <InlineData(Utils.ResponseTypes.ConsultasResponse, "{}", "{}|")>
     Sub GetResponseMessageFormateaCadaRespuesta(tipo As Utils.ResponseTypes, respuesta As String, esperado As String)
