@@ -7,28 +7,30 @@ Public Class BasesDeDatosTests
     <InlineData("sqlserver")>
     <InlineData("oracle")>
     Sub PantallaDePendientesCargaAmbasPestanasPorTipo(tipoBase As String)
-        Demo.Preparar(tipoBase)
-        Using form As New PendientesDeRespuesta
-            form.Show()
-            Assert.Equal({"4", "5"}, Codigos(form.dgvPendientesRespuesta.Rows))
-            form.cbTipoComprobante_resp.SelectedItem = "NotaCredito"
-            Assert.Equal({"7"}, Codigos(form.dgvPendientesRespuesta.Rows))
+        EnVentanas(Sub()
+            Demo.Preparar(tipoBase)
+            Using form As New PendientesDeRespuesta
+                form.Show()
+                Assert.Equal({"4", "5"}, Codigos(form.dgvPendientesRespuesta.Rows))
+                form.cbTipoComprobante_resp.SelectedItem = "NotaCredito"
+                Assert.Equal({"7"}, Codigos(form.dgvPendientesRespuesta.Rows))
 
-            form.TabControl1.SelectedTab = form.pendientesEnvio
-            Assert.Equal({"1", "2", "3"}, Codigos(form.dgvPendientesEnvio.Rows))
-            form.cbTipoComprobante_env.SelectedItem = "NotaRemision"
-            Assert.Equal({"8"}, Codigos(form.dgvPendientesEnvio.Rows))
+                form.TabControl1.SelectedTab = form.pendientesEnvio
+                Assert.Equal({"1", "2", "3"}, Codigos(form.dgvPendientesEnvio.Rows))
+                form.cbTipoComprobante_env.SelectedItem = "NotaRemision"
+                Assert.Equal({"8"}, Codigos(form.dgvPendientesEnvio.Rows))
 
-            form.btnMarcarTodoPendEnv.PerformClick()
-            Assert.Equal("Desmarcar Todo", form.btnMarcarTodoPendEnv.Text)
-            Assert.Equal({"NotaRemision"}, form.CargarSeleccionados(form.dgvPendientesEnvio).Rows.Cast(Of DataRow).Select(Function(f) CStr(f("TipoMovimiento"))))
-            form.btnMarcarTodoPendEnv.PerformClick()
-            Assert.Empty(form.CargarSeleccionados(form.dgvPendientesEnvio).Rows)
+                form.btnMarcarTodoPendEnv.PerformClick()
+                Assert.Equal("Desmarcar Todo", form.btnMarcarTodoPendEnv.Text)
+                Assert.Equal({"NotaRemision"}, form.CargarSeleccionados(form.dgvPendientesEnvio).Rows.Cast(Of DataRow).Select(Function(f) CStr(f("TipoMovimiento"))))
+                form.btnMarcarTodoPendEnv.PerformClick()
+                Assert.Empty(form.CargarSeleccionados(form.dgvPendientesEnvio).Rows)
 
-            Call New Funcion.Funcion().ExecuteScalar("UPDATE DOCUMENTOS_ELECTRONICOS SET NUMEROLOTE = NULL WHERE CODIGO = 9")
-            form.btn_refresh_env.PerformClick()
-            Assert.Equal({"8", "9"}, Codigos(form.dgvPendientesEnvio.Rows))
-        End Using
+                Call New Funcion.Funcion().ExecuteScalar("UPDATE DOCUMENTOS_ELECTRONICOS SET NUMEROLOTE = NULL WHERE CODIGO = 9")
+                form.btn_refresh_env.PerformClick()
+                Assert.Equal({"8", "9"}, Codigos(form.dgvPendientesEnvio.Rows))
+            End Using
+        End Sub)
     End Sub
 
     <Theory>
