@@ -3,7 +3,7 @@ Imports System.Windows.Forms.Keys
 Imports System.Xml
 ''' <summary>
 ''' Lookup dialog. Callers set the shared Nombretablabus, Codigobus, Descripcionbus and
-''' NumCodigoBus, plus the public opCampoN and query fields, before showing it, then read
+''' NumCodigoBus, plus the public opCampoN, query fields and tipoBase, before showing it, then read
 ''' ResultadoBusqueda. DialogResult is OK only when a record was picked.
 ''' </summary>
 Public Class BuscadoresGrilla
@@ -34,12 +34,14 @@ Public Class BuscadoresGrilla
     Public sentencia_where As String = ""
     Public group_by As String = ""
     Public having As String = ""
+    Public tipoBase As Evdevia.Utils.TipoBase
     ' ATRIBUTO ESTATICO PARA CREAR LA SENTENCIA SQL DESDE EL FORMULARIO:
     Public Shared Nombretablabus As String
     Public Shared Codigobus As String
     Public Shared Descripcionbus As String
     Public Shared NumCodigoBus As String
     Private Color1, Color2 As String
+    Private CodEmpresa As String
 
     Private RegistroTotalCargado As Long
     Private EsFecha As Boolean
@@ -78,6 +80,7 @@ Public Class BuscadoresGrilla
                     If nodeSearch.Attributes.GetNamedItem("value").Value = "1" Then selectDescripcion = True
 
                 End If
+                If nodeSearch.Attributes.GetNamedItem("key").Value = "CodEmpresa" Then CodEmpresa = nodeSearch.Attributes.GetNamedItem("value").Value
             End If
         Next
     End Sub
@@ -588,6 +591,12 @@ Public Class BuscadoresGrilla
             Me.Filtro += " AND CODEMPRESA = "
         Else
             Me.Filtro += " AND " & Me.sentencia_where
+        End If
+        Dim consultas As New Evdevia.Consultas
+        If tipoBase = Evdevia.Utils.TipoBase.Oracle Then
+            dtResultado = consultas.CargarBuscadorGrilla_OR(Nombretablabus, Codigobus, NumCodigoBus, Descripcionbus, CodEmpresa, orden, Me.Filtro, group_by, having, "", opCampo1, opCampo2, opCampo3, opCampo4)
+        Else
+            dtResultado = consultas.CargarBuscadorGrilla(Nombretablabus, Codigobus, NumCodigoBus, Descripcionbus, CodEmpresa, orden, Me.Filtro, group_by, having, "", opCampo1, opCampo2, opCampo3, opCampo4)
         End If
         ' Remembered so KeyPress can tell whether the full result is still being shown.
         RegistroTotalCargado = dtResultado.Rows.Count

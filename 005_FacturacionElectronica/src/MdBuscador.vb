@@ -40,6 +40,11 @@ Module MdBuscador
 
         Dim tabla As String = nombre_tabla
 
+        BuscadoresGrilla.Nombretablabus = tabla
+        BuscadoresGrilla.Codigobus = campo_clave
+        BuscadoresGrilla.Descripcionbus = campo_descripcion
+        BuscadoresGrilla.NumCodigoBus = campo_numero
+        BuscadoresGrilla.tipoBase = tipoBase
         BuscadoresGrilla.Titulo_Buscador = Titulo_Buscador
 
         BuscadoresGrilla.sentencia_where = sentencia_where
