@@ -1,6 +1,6 @@
 #!/usr/bin/env bash
 # Builds every part, starts the stand-ins of stubs/ and runs all tests under Mono, on a virtual
-# display (Xvfb) when there is none.
+# display (Xvfb) when there is none (stubs/up.sh).
 # The last line it prints is "N passed, N failed".
 set -uo pipefail
 cd "$(dirname "$0")"
@@ -9,8 +9,7 @@ dotnet build FacturacionElectronica.slnx -nologo -v q || exit 1
 export TDS_PORT=14331 API_PORT=5081
 source stubs/up.sh tests/FacturacionElectronica.Tests/bin/Debug/net48
 salida=$(mktemp)
-if [ -n "${DISPLAY:-}" ]; then pantalla=(); else pantalla=(xvfb-run -a -s "-screen 0 1280x1024x24"); fi
-"${pantalla[@]}" dotnet test tests/FacturacionElectronica.Tests --no-build -nologo 2>&1 | tee "$salida"
+MONO_IOMAP=all dotnet test tests/FacturacionElectronica.Tests --no-build -nologo 2>&1 | tee "$salida"
 estado=${PIPESTATUS[0]}
 resumen=$(grep -E "^(Passed|Failed)!" "$salida" | tail -n 1)
 rm -f "$salida"

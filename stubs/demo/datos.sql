@@ -1,6 +1,7 @@
 -- Demo data for the stand-ins: documents of each type in both waiting states, one approved
 -- document with its CDC, and one company. build_demo_db.py adds the web API stand-in's URL.
--- INUTILIZACIONES is the web API stand-in's own record of the voided numbers.
+-- INUTILIZACIONES is the web API stand-in's own record of the voided numbers; CLIENTES is a table
+-- for the lookup dialog's example.
 INSERT INTO DOCUMENTOS_ELECTRONICOS (CODIGO, TIPOMOVIMIENTO, NUMERO, FECHA, NUMEROLOTE, ESTADOSET, CDC, DESCRIPCION_RESULTADO) VALUES
     (1, 'Factura', '001-001-0000001', '2026-12-01', NULL, NULL, NULL, NULL),
     (2, 'Factura', '001-001-0000002', '2026-12-02', NULL, NULL, NULL, NULL),
@@ -21,3 +22,18 @@ CREATE TABLE INUTILIZACIONES (
     NUMERO VARCHAR(15) NOT NULL,
     PRIMARY KEY (TIMBRADO, TIPO, NUMERO)
 );
+
+CREATE TABLE CLIENTES (
+    CODCLIENTE INT NOT NULL PRIMARY KEY,
+    NUMCLIENTE VARCHAR(10) NOT NULL,
+    NOMBRE VARCHAR(60) NOT NULL,
+    RUC VARCHAR(15) NOT NULL,
+    CODEMPRESA INT NOT NULL
+);
+
+INSERT INTO CLIENTES (CODCLIENTE, NUMCLIENTE, NOMBRE, RUC, CODEMPRESA) VALUES
+    (1, '100', 'Comercial Asuncion', '80012345-6', 1),
+    (2, '101', 'Ferreteria Gomez', '80023456-7', 1),
+    (3, '102', 'Distribuidora del Este', '80034567-8', 1),
+    (4, '110', 'Gomez Hermanos', '80045678-9', 1),
+    (5, '200', 'Gomez y Cia', '80056789-0', 2);

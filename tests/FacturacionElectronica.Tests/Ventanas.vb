@@ -47,6 +47,17 @@ Friend Module Ventanas
         Loop
     End Sub
 
+    ''' <summary>Types the keys into the control once its window is active and it has the focus; False till then.</summary>
+    Function Teclear(control As Control, teclas As String) As Boolean
+        If Form.ActiveForm IsNot control.FindForm() Then
+            control.FindForm().Activate()
+            Return False
+        End If
+        If Not (control.Focus() AndAlso control.Focused) Then Return False
+        SendKeys.Send(teclas)
+        Return True
+    End Function
+
     ''' <summary>While it lives, answers each modal window that opens with the next answer given (else Cancel), and keeps them.</summary>
     Class Dialogos
         Implements IDisposable
