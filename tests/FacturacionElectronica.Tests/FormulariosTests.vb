@@ -29,4 +29,19 @@ Public Class FormulariosTests
             End Using
         End Sub)
     End Sub
+
+    <Theory>
+    <InlineData(DialogResult.No, "EnvioDE: Factura - 1")>
+    <InlineData(DialogResult.Yes, "")>
+    Sub LimpiarLogPreguntaAntesDeBorrar(respuesta As DialogResult, queda As String)
+        EnVentanas(Sub()
+            Using form As New formFacturacionElectronica(False), dialogos As New Dialogos(respuesta)
+                form.Show()
+                form.log_consultas.AppendText("EnvioDE: Factura - 1")
+                form.btn_limpiarLog.PerformClick()
+                Assert.Single(dialogos.Vistos)
+                Assert.Equal(queda, form.log_consultas.Text)
+            End Using
+        End Sub)
+    End Sub
 End Class
