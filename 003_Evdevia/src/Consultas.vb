@@ -125,8 +125,8 @@ Public Class Consultas
         If tipoMov <> "" Then
             sql = sql & " WHERE RTRIM(TIPOMOVIMIENTO) = @tipoMov " & " " & vbCrLf
         End If
-        If desdeFecha <> "" Then sql = sql & " AND FECHA >= @desdeFecha"
-        If hastaFecha <> "" Then sql = sql & " AND FECHA <= @hastaFecha"
+        If desdeFecha <> "" Then sql = sql & If(sql.Contains(" WHERE "), " AND", " WHERE") & " FECHA >= @desdeFecha"
+        If hastaFecha <> "" Then sql = sql & If(sql.Contains(" WHERE "), " AND", " WHERE") & " FECHA <= @hastaFecha"
         Try
             Dim cmd As New SqlCommand(sql, cnn)
             If tipoMov <> "" Then cmd.Parameters.AddWithValue("@tipoMov", tipoMov)
@@ -154,8 +154,8 @@ Public Class Consultas
         If tipoMov <> "" Then
             sql = sql & " WHERE RTRIM(TIPOMOVIMIENTO) = :tipoMov " & " " & vbCrLf
         End If
-        If desdeFecha <> "" Then sql = sql & " AND FECHA >= :desdeFecha"
-        If hastaFecha <> "" Then sql = sql & " AND FECHA <= :hastaFecha"
+        If desdeFecha <> "" Then sql = sql & If(sql.Contains(" WHERE "), " AND", " WHERE") & " FECHA >= :desdeFecha"
+        If hastaFecha <> "" Then sql = sql & If(sql.Contains(" WHERE "), " AND", " WHERE") & " FECHA <= :hastaFecha"
         Try
             Dim cmd As New OracleCommand(sql, cnn)
             If tipoMov <> "" Then cmd.Parameters.Add(New OracleParameter("tipoMov", tipoMov))
@@ -228,8 +228,8 @@ Public Class Consultas
         If tipoMov <> "" Then
             sql = sql & " WHERE RTRIM(TIPOMOVIMIENTO) = @tipoMov " & " " & vbCrLf
         End If
-        If desdeFecha <> "" Then sql = sql & " AND FECHA >= @desdeFecha"
-        If hastaFecha <> "" Then sql = sql & " AND FECHA <= @hastaFecha"
+        If desdeFecha <> "" Then sql = sql & If(sql.Contains(" WHERE "), " AND", " WHERE") & " FECHA >= @desdeFecha"
+        If hastaFecha <> "" Then sql = sql & If(sql.Contains(" WHERE "), " AND", " WHERE") & " FECHA <= @hastaFecha"
         Try
             Dim cmd As New SqlCommand(sql, cnn)
             If tipoMov <> "" Then cmd.Parameters.AddWithValue("@tipoMov", tipoMov)
@@ -256,8 +256,8 @@ Public Class Consultas
         If tipoMov <> "" Then
             sql = sql & " WHERE RTRIM(TIPOMOVIMIENTO) = :tipoMov " & " " & vbCrLf
         End If
-        If desdeFecha <> "" Then sql = sql & " AND FECHA >= :desdeFecha"
-        If hastaFecha <> "" Then sql = sql & " AND FECHA <= :hastaFecha"
+        If desdeFecha <> "" Then sql = sql & If(sql.Contains(" WHERE "), " AND", " WHERE") & " FECHA >= :desdeFecha"
+        If hastaFecha <> "" Then sql = sql & If(sql.Contains(" WHERE "), " AND", " WHERE") & " FECHA <= :hastaFecha"
         Try
             Dim cmd As New OracleCommand(sql, cnn)
             If tipoMov <> "" Then cmd.Parameters.Add(New OracleParameter("tipoMov", tipoMov))
@@ -345,6 +345,7 @@ Public Class Consultas
             MsgBox(ex.ToString)
         Finally
             dt.Dispose()
+            cnn?.Close()
         End Try
     End Function
 
@@ -419,6 +420,7 @@ Public Class Consultas
             MsgBox(ex.ToString)
         Finally
             dt.Dispose()
+            cnn_or?.Close()
         End Try
     End Function
 

@@ -119,7 +119,7 @@ Public Class Utils
     End Function
     Public Shared Function ReadJsonConfig_Frecuencia() As Integer
         Dim appSettings As AppSettings = ReadAppSettings()
-        Return CInt(appSettings.ApiSettings.ConnectionString)
+        Return CInt(appSettings.ApiSettings.Periodo)
     End Function
 
     ''' <summary>

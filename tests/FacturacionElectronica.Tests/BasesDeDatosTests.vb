@@ -45,15 +45,18 @@ Public Class BasesDeDatosTests
     End Sub
 
     <Theory>
-    <InlineData("sqlserver", "Factura", "4 5", "1 2 3")>
-    <InlineData("sqlserver", "NotaRemision", "9", "8")>
-    <InlineData("oracle", "NotaCredito", "7", "6")>
-    <InlineData("oracle", "Otro", "", "")>
-    Sub PendientesFiltranPorTipo(tipoBase As String, tipo As String, respuesta As String, envio As String)
+    <InlineData("sqlserver", "Factura", "", "", "4 5", "1 2 3")>
+    <InlineData("sqlserver", "NotaRemision", "", "", "9", "8")>
+    <InlineData("oracle", "NotaCredito", "", "", "7", "6")>
+    <InlineData("oracle", "Otro", "", "", "", "")>
+    <InlineData("sqlserver", "Factura", "2026-12-02", "", "5", "2 3")>
+    <InlineData("sqlserver", "", "2026-11-29", "2026-12-02", "7 9", "1 2")>
+    <InlineData("oracle", "", "", "2026-11-29", "4 7", "")>
+    Sub PendientesFiltranPorTipoYFechas(tipoBase As String, tipo As String, desde As String, hasta As String, respuesta As String, envio As String)
         Demo.Preparar(tipoBase)
         Dim oracle = tipoBase = "oracle"
-        Assert.Equal(respuesta, String.Join(" ", Codigos(If(oracle, Consultas.GetPendientesDeRespuesta_OR_F(tipo), Consultas.GetPendientesDeRespuesta_F(tipo)).Rows)))
-        Assert.Equal(envio, String.Join(" ", Codigos(If(oracle, Consultas.GetPendientesDeEnvio_OR_F(tipo), Consultas.GetPendientesDeEnvio_F(tipo)).Rows)))
+        Assert.Equal(respuesta, String.Join(" ", Codigos(If(oracle, Consultas.GetPendientesDeRespuesta_OR_F(tipo, desde, hasta), Consultas.GetPendientesDeRespuesta_F(tipo, desde, hasta)).Rows)))
+        Assert.Equal(envio, String.Join(" ", Codigos(If(oracle, Consultas.GetPendientesDeEnvio_OR_F(tipo, desde, hasta), Consultas.GetPendientesDeEnvio_F(tipo, desde, hasta)).Rows)))
     End Sub
 
     <Fact>

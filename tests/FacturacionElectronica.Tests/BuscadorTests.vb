@@ -56,4 +56,14 @@ Public Class BuscadorTests
             Assert.Equal("0", MdBuscador.Campo_clave_tablas)
         End Sub)
     End Sub
+
+    <Fact>
+    Sub BuscadorCierraLaConexionDeCadaLectura()
+        Demo.Preparar("sqlserver")
+        ' A pool of one connection: a connection the lookup leaves open keeps the next one waiting.
+        Dim ajustes = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "appsettings.json")
+        File.WriteAllText(ajustes, File.ReadAllText(ajustes).Replace("Password=demo", "Password=demo;Max Pool Size=1;Connect Timeout=2"))
+        Assert.Equal(4, New Consultas().CargarBuscadorGrilla("CLIENTES", "CODCLIENTE", "NUMCLIENTE", "NOMBRE", "1", 0).Rows.Count)
+        Call New BD.ABD().Abrir().Close()
+    End Sub
 End Class
