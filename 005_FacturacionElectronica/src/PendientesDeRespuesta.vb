@@ -201,9 +201,9 @@ Public Class PendientesDeRespuesta
         AuxBooleanEnv = False
     End Function
 
-    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles btn_Enviar_pend_resp.Click
+    Private Async Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles btn_Enviar_pend_resp.Click
         btn_Enviar_pend_resp.Enabled = False
-        PendientesRespuestaAsync()
+        Await PendientesRespuestaAsync()
         btn_Enviar_pend_resp.Enabled = True
     End Sub
 
@@ -239,9 +239,9 @@ Public Class PendientesDeRespuesta
     End Sub
 
 
-    Private Sub Enviar_pend_env_Click(sender As Object, e As EventArgs) Handles btn_Enviar_pend_env.Click
+    Private Async Sub Enviar_pend_env_Click(sender As Object, e As EventArgs) Handles btn_Enviar_pend_env.Click
         btn_Enviar_pend_env.Enabled = False
-        EnvioPendientesAsync()
+        Await EnvioPendientesAsync()
         btn_Enviar_pend_env.Enabled = True
     End Sub
 
@@ -371,7 +371,7 @@ Public Class PendientesDeRespuesta
                                                      log_PendientesRespuesta.AppendText(mensaje)
                                                  End Sub
         Dim DtSeleccionados As DataTable = CargarSeleccionados(dgvPendientesRespuesta)
-        procesos.ConsultaPendientesDeRespuestaAsync(DtSeleccionados, actualizarLog)
+        Await procesos.ConsultaPendientesDeRespuestaAsync(DtSeleccionados, actualizarLog)
 
     End Function
 
@@ -386,7 +386,7 @@ Public Class PendientesDeRespuesta
                                                      log_PendientesEnvio.AppendText(mensaje)
                                                  End Sub
         Dim DtSeleccionados As DataTable = CargarSeleccionados(dgvPendientesEnvio)
-        procesos.ConsultaPendientesDeEnvioAsync(DtSeleccionados, actualizarLog)
+        Await procesos.ConsultaPendientesDeEnvioAsync(DtSeleccionados, actualizarLog)
 
     End Function
 End Class

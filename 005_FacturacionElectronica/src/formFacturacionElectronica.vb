@@ -268,7 +268,7 @@ Public Class formFacturacionElectronica
         End If
     End Function
 
-    Private Async Sub ConsultarPendientesDeRespuestas()
+    Private Async Function ConsultarPendientesDeRespuestas() As Task
         Dim actualizar As Action(Of String) = Sub(mensaje) ActualizarRichTextBox(mensaje)
         ' When tipobase is neither SqlServer nor Oracle, this run does nothing.
         If tipobase = Evdevia.Utils.TipoBase.SqlServer Then
@@ -276,16 +276,16 @@ Public Class formFacturacionElectronica
         ElseIf tipobase = Evdevia.Utils.TipoBase.Oracle Then
             Await procesos.ConsultaPendientesDeRespuestaAsync(Evdevia.Consultas.GetPendientesDeRespuesta_OR(""), actualizar)
         End If
-    End Sub
+    End Function
 
-    Private Async Sub ConsultarPendientesDeEnvio()
+    Private Async Function ConsultarPendientesDeEnvio() As Task
         Dim actualizar As Action(Of String) = Sub(mensaje) ActualizarRichTextBox(mensaje)
         If tipobase = Evdevia.Utils.TipoBase.SqlServer Then
             Await procesos.ConsultaPendientesDeEnvioAsync(Evdevia.Consultas.GetPendientesDeEnvio(""), actualizar)
         ElseIf tipobase = Evdevia.Utils.TipoBase.Oracle Then
             Await procesos.ConsultaPendientesDeEnvioAsync(Evdevia.Consultas.GetPendientesDeEnvio_OR(""), actualizar)
         End If
-    End Sub
+    End Function
 
 
 End Class

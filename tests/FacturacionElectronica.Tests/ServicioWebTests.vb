@@ -11,6 +11,9 @@ Public Class ServicioWebTests
     Sub ModoAutomaticoEnviaYConsultaCadaPendiente()
         EnVentanas(Sub()
             Demo.Preparar("sqlserver")
+            ' A period shorter than a pass: the next pass waits for the last one, so no document is consulted twice.
+            Dim ajustes = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "appsettings.json")
+            IO.File.WriteAllText(ajustes, IO.File.ReadAllText(ajustes).Replace("""Periodo"": ""500""", """Periodo"": ""20"""))
             Using form As New formFacturacionElectronica(False)
                 form.Show()
                 Esperar(Function() Not form.boolEnEjecucion)
@@ -29,6 +32,7 @@ Public Class ServicioWebTests
                 Assert.Contains("Consulta de Respuesta: Factura - 4" & vbNewLine & "Numero de Comprobante: 001-001-0000004, estado: Aprobado", form.log_consultas.Text)
                 Assert.Contains("Factura-5", form.procesos.ReenvioEnEspera.Keys.Cast(Of String))
                 Assert.Equal("Aprobado", Estado(4))
+                Assert.Equal(1, form.log_consultas.Text.Split({"Consulta de Respuesta: NotaRemision - 9"}, StringSplitOptions.None).Length - 1)
             End Using
         End Sub)
     End Sub
@@ -68,14 +72,16 @@ Public Class ServicioWebTests
                 form.Show()
                 form.btnMarcarTodoPendResp.PerformClick()
                 form.btn_Enviar_pend_resp.PerformClick()
-                Esperar(Function() form.log_PendientesRespuesta.Text.Contains("Factura - 5"))
+                Assert.False(form.btn_Enviar_pend_resp.Enabled)
+                Esperar(Function() form.btn_Enviar_pend_resp.Enabled)
                 Assert.Contains("Numero de Comprobante: 001-001-0000004, estado: Aprobado", form.log_PendientesRespuesta.Text)
                 Assert.Contains("Numero de Comprobante: 001-001-0000005, estado: Rechazado", form.log_PendientesRespuesta.Text)
 
                 form.TabControl1.SelectedTab = form.pendientesEnvio
                 form.dgvPendientesEnvio.Rows(1).Cells(0).Value = True
                 form.btn_Enviar_pend_env.PerformClick()
-                Esperar(Function() form.log_PendientesEnvio.Text.Contains("estado: Recibido"))
+                Assert.False(form.btn_Enviar_pend_env.Enabled)
+                Esperar(Function() form.btn_Enviar_pend_env.Enabled)
                 Assert.StartsWith(vbNewLine & "EnvioDE: Factura - 2" & vbNewLine & "Numero de Comprobante: 001-001-0000002", form.log_PendientesEnvio.Text)
                 Assert.Equal(0, form.log_PendientesRespuesta.Text.Split({"EnvioDE"}, StringSplitOptions.None).Length - 1)
             End Using
