@@ -4,6 +4,7 @@
 Public Class frmLog
 
     Public Sub New()
+        InitializeComponent()
     End Sub
 
     Private Sub frmLog_Load(sender As Object, e As EventArgs) Handles MyBase.Load
