@@ -585,7 +585,7 @@ Public Class BuscadoresGrilla
         ' With grouping, "MAX(NOMBRE)" becomes "(NOMBRE)", so the filter works on the plain
         ' column.
         If Me.group_by <> "" Then Me.Filtro = Me.Filtro.Replace("MAX", "").Replace("MIN", "") 'para ordenar usando funciones agregadas
-        Me.Filtro += " LIKE '%" & elementoBuscado & "%' "
+        Me.Filtro += " LIKE '%" & elementoBuscado.Replace("'", "''") & "%' "
 
         If Me.sentencia_where = "" Then
             Me.Filtro += " AND CODEMPRESA = "

@@ -45,13 +45,28 @@ Public Class BuscadorTests
                          {MdBuscador.Campo_clave_tablas, MdBuscador.Campo_numero_tablas, MdBuscador.Campo_descripcion_tablas, MdBuscador.Campo1_clave})
             Assert.Contains("""BuscarCodigo"" value=""1""", File.ReadAllText(ajustes))
 
-            ' Opened again in the mode last used, and closed without a pick (Mono's SendKeys sends no Escape).
+            ' Opened again in the mode last used, searched for a quote without an error, and closed
+            ' without a pick (Mono's SendKeys sends no Escape).
             Dim modo = False
+            Dim errores As Dialogos = Nothing
             Buscar(Function(d)
                        modo = d.opDescripcion.Checked
+                       If errores Is Nothing Then
+                           errores = New Dialogos()
+                           errores.Vistos.Add(d)
+                       End If
+                       ' Mono's SendKeys types no quote, so the box gets it as the WM_CHAR message of the key.
+                       If Not Teclear(d.TxtBuscar, "") Then Return False
+                       GetType(TextBox).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(d.TxtBuscar, {Message.Create(d.TxtBuscar.Handle, &H102, New IntPtr(AscW("'"c)), IntPtr.Zero)})
+                       Return True
+                   End Function,
+                   Function(d)
+                       If Filas(d) <> 0 Then Return False
                        d.Close()
                        Return True
                    End Function)
+            errores.Dispose()
+            Assert.Single(errores.Vistos)
             Assert.True(modo)
             Assert.Equal("0", MdBuscador.Campo_clave_tablas)
         End Sub)
