@@ -297,15 +297,18 @@ Partial Public Class Fecha
             Return strSeparador
         End Get
         Set(ByVal value As String)
+            Dim mostrabaMascara As Boolean = (Me.Text = strMascara)
             ' In Visual Basic, Nothing also compares equal to "", so both fall back to "/".
             If value = "" Then
                 strSeparador = "/"
             Else
-                ' The mask is rebuilt, but the text already in the box keeps its old separator.
+                ' The mask is rebuilt; a box showing the old mask shows the new one, and a date
+                ' already in the box keeps its old separator.
                 strSeparador = value
             End If
             ' Regeneramos la máscara con el separador que se ha elegido
             CrearMascara(strSeparador)
+            If mostrabaMascara Then Me.Text = strMascara
         End Set
     End Property
 
@@ -354,11 +357,9 @@ Partial Public Class Fecha
         Get
             If IsDate(Me.Text) Then
                 Dim strResultado As String = ""
-                ' The positions assume a ten-character text laid out as dd?mm?yyyy, so
-                ' "dd/mm/yyyy" becomes "yyyymmdd 00:00:00". A shorter text that IsDate still
-                ' accepts, such as a one-digit day, makes Substring throw
-                ' ArgumentOutOfRangeException.
-                strResultado = strResultado & Me.Text.Substring(6, 4) & Me.Text.Substring(3, 2) & Me.Text.Substring(0, 2) + " 00:00:00"
+                ' The text is read as a date in the current culture, as FechaDate reads it, so
+                ' "dd/mm/yyyy" in a day-first culture becomes "yyyymmdd 00:00:00".
+                strResultado = strResultado & CDate(Me.Text).ToString("yyyyMMdd", Globalization.CultureInfo.InvariantCulture) + " 00:00:00"
                 Return strResultado
             Else
                 Return ""

@@ -2,10 +2,10 @@ Imports System.Globalization
 
 ''' <summary>The Fecha date box, typed into as a user in Paraguay (day first) would.</summary>
 Public Class FechaTests
-    Private Shared Sub ConFecha(prueba As Action(Of Fecha.Fecha, Button))
+    Private Shared Sub ConFecha(prueba As Action(Of Fecha.Fecha, Button), Optional nombreCultura As String = "es-PY")
         EnVentanas(Sub()
             Dim cultura = Threading.Thread.CurrentThread.CurrentCulture
-            Threading.Thread.CurrentThread.CurrentCulture = New CultureInfo("es-PY")
+            Threading.Thread.CurrentThread.CurrentCulture = New CultureInfo(nombreCultura)
             Try
                 Using ventana As New Form, fecha As New Fecha.Fecha, boton As New Button With {.Top = 40}
                     ventana.Controls.AddRange({fecha, boton})
@@ -26,6 +26,14 @@ Public Class FechaTests
                      Assert.Equal("01/12/2026", fecha.Text)
                      Assert.Equal("20261201 00:00:00", fecha.FechaANSI)
                  End Sub)
+    End Sub
+
+    <Fact>
+    Sub FechaANSIDeUnaFechaMesPrimeroSinCeros()
+        ConFecha(Sub(fecha, boton)
+                     fecha.FechaDate = New Date(2026, 1, 5)
+                     Assert.Equal("20260105 00:00:00", fecha.FechaANSI)
+                 End Sub, "en-US")
     End Sub
 
     <Fact>
