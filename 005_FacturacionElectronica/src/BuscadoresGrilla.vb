@@ -257,9 +257,10 @@ Public Class BuscadoresGrilla
             e.Handled = True
         End If
         ' KeyPress fires before the TextBox updates Text, so the new character is appended by
-        ' hand: "AB" plus "c" gives "ABC".
+        ' hand: "AB" plus "c" gives "ABC", and a backspace drops the last one: "AB" gives "A".
         elementoBuscado = Me.TxtBuscar.Text.Trim + e.KeyChar.ToString.ToUpper
         elementoBuscado = Replace(elementoBuscado, Chr(8), "") 'borro el back space para que no me genere un like incorrecto.
+        If Tecla = 8 And elementoBuscado <> "" Then elementoBuscado = elementoBuscado.Remove(elementoBuscado.Length - 1)
         If elementoBuscado <> elementoBuscadoAnt And Not empezoBusqueda Then
             empezoBusqueda = True
         End If

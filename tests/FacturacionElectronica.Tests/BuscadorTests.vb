@@ -38,7 +38,8 @@ Public Class BuscadorTests
                        d.opDescripcion.Checked = True
                        Return True
                    End Function,
-                   Function(d) Teclear(d.TxtBuscar, "gom"),
+                   Function(d) Teclear(d.TxtBuscar, "gomx"),
+                   Function(d) Filas(d) = 0 AndAlso Teclear(d.TxtBuscar, "{BACKSPACE}"),
                    Function(d) Filas(d) = 2 AndAlso Teclear(d.TxtBuscar, "{DOWN}"),
                    Function(d) Teclear(d.TxtBuscar, "{ENTER}"))
             Assert.Equal({"4", "110", "Gomez Hermanos", "80045678-9"},
