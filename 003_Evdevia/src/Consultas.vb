@@ -28,6 +28,7 @@ Public Class Consultas
             da.Fill(dt)
             Return dt
         Finally
+            cnn.Close()
         End Try
     End Function
 
@@ -61,6 +62,7 @@ Public Class Consultas
             Dim da As New SqlDataAdapter(cmd)
             da.Fill(dt)
         Catch ex As Exception
+            Console.WriteLine(ex.Message)
             Return Nothing
         Finally
             cnn.Close()
@@ -343,6 +345,7 @@ Public Class Consultas
             Return dt
         Catch ex As Exception
             MsgBox(ex.ToString)
+            Return New DataTable("dtResultado")
         Finally
             dt.Dispose()
             cnn?.Close()
@@ -418,6 +421,7 @@ Public Class Consultas
             Return dt
         Catch ex As Exception
             MsgBox(ex.ToString)
+            Return New DataTable("dtResultado")
         Finally
             dt.Dispose()
             cnn_or?.Close()
@@ -450,6 +454,7 @@ Public Class Consultas
             End If
             da.Fill(dt)
         Catch ex As Exception
+            Console.WriteLine(ex.Message)
             dt = Nothing
         Finally
             If cnn IsNot Nothing Then
@@ -485,6 +490,7 @@ Public Class Consultas
             End If
             da.Fill(dt)
         Catch ex As Exception
+            Console.WriteLine(ex.Message)
             dt = Nothing
         Finally
             If cnn IsNot Nothing Then
@@ -507,6 +513,7 @@ Public Class Consultas
             Dim da As New SqlDataAdapter(cmd)
             da.Fill(dt)
         Catch ex As Exception
+            Console.WriteLine(ex.Message)
             Return Nothing
         Finally
             cnn.Close()
