@@ -17,6 +17,7 @@ Public Class InutilizacionDeComprobantes
 
     Public Sub LimpiarCampos()
         Me.txt_NroComprobanteDesde.Text = ""
+        Me.txt_NroComprobanteHasta.Text = ""
         Me.txt_timbrado.Text = ""
         ' Rebinding to the enum values reloads the list each time the fields are cleared.
         Me.cbTipoComprobante.DataSource = [Enum].GetValues(GetType(Evdevia.Utils.Documentos_id))

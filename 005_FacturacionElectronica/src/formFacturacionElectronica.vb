@@ -63,6 +63,7 @@ Public Class formFacturacionElectronica
         Next
 
         formulario.ShowDialog()
+        formulario.Dispose()
         Me.Refresh()
     End Sub
 
@@ -238,7 +239,7 @@ Public Class formFacturacionElectronica
                     ' loop.
                     respuesta = ex.Message
                 End Try
-                sb.Append("Consulta de Respuesta: " & row("TIPOMOVIMIENTO") & " - " & row("CODIGO"))
+                sb.Append(vbNewLine & "Consulta de Respuesta: " & row("TIPOMOVIMIENTO") & " - " & row("CODIGO") & vbNewLine)
                 sb.Append(respuesta)
                 ActualizarRichTextBox(sb.ToString)
                 sb.Clear()
@@ -260,7 +261,7 @@ Public Class formFacturacionElectronica
                     ' loop goes on.
                     respuesta = ex.Message
                 End Try
-                sb.Append("EnvioDE: " & row("TIPOMOVIMIENTO") & " - " & row("CODIGO"))
+                sb.Append(vbNewLine & "EnvioDE: " & row("TIPOMOVIMIENTO") & " - " & row("CODIGO") & vbNewLine)
                 sb.Append(respuesta)
                 ActualizarRichTextBox(sb.ToString)
                 sb.Clear()
