@@ -342,8 +342,8 @@ Public Class BuscadoresGrilla
             .Width = 0
         End With
 
-        Dim ActividadCodigo As New DataGridTextBoxColumn
-        With ActividadCodigo
+        Dim NumCodigoCol As New DataGridTextBoxColumn
+        With NumCodigoCol
             .MappingName = "NUMCODIGO"
             .HeaderText = "Codigo"
             .Width = 150
@@ -410,7 +410,7 @@ Public Class BuscadoresGrilla
         ' This Add order defines the indexes read through dgResultado(row, n) throughout the form.
         ' Descripcion must stay third.
         Dg.GridColumnStyles.Add(CodigoCol)
-        Dg.GridColumnStyles.Add(ActividadCodigo)
+        Dg.GridColumnStyles.Add(NumCodigoCol)
         Dg.GridColumnStyles.Add(DescripcionCol)
         Dg.GridColumnStyles.Add(Campo1Col)
         Dg.GridColumnStyles.Add(Campo2Col)

@@ -49,7 +49,7 @@ Public Class CancelacionDeComprobantes
     ''' The label warns the cancellation cannot be reversed, so it runs only when the user answers
     ''' Yes.
     ''' </summary>
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles btn_enviar.Click
+    Private Sub btn_enviar_Click(sender As Object, e As EventArgs) Handles btn_enviar.Click
         Dim Boton As System.Windows.Forms.DialogResult
         Boton = MessageBox.Show("Desea cancelar el registro con CDC: " & txt_CDC.Text.Trim & "?", "Comercial Demo", MessageBoxButtons.YesNo)
 
@@ -82,14 +82,14 @@ Public Class CancelacionDeComprobantes
         End Select
     End Sub
 
-    Private Sub txt_NroComprobante_TextChanged(sender As Object, e As EventArgs) Handles txt_CDC.TextChanged
+    Private Sub txt_CDC_TextChanged(sender As Object, e As EventArgs) Handles txt_CDC.TextChanged
 
     End Sub
 
     ''' <summary>
     ''' Up and Down move focus between the buttons for keyboard-only use.
     ''' </summary>
-    Private Sub txt_NroComprobante_KeyDown(sender As Object, e As KeyEventArgs) Handles txt_CDC.KeyDown
+    Private Sub txt_CDC_KeyDown(sender As Object, e As KeyEventArgs) Handles txt_CDC.KeyDown
 
         Select Case e.KeyCode
             Case Keys.Up

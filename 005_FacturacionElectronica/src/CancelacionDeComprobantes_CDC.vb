@@ -42,7 +42,7 @@ Public Class CancelacionDeComprobantes_CDC
 
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles btn_enviar.Click
+    Private Sub btn_enviar_Click(sender As Object, e As EventArgs) Handles btn_enviar.Click
 
     End Sub
 

@@ -23,13 +23,13 @@ Public Class InutilizacionDeComprobantes
         Me.cbTipoComprobante.DataSource = [Enum].GetValues(GetType(Evdevia.Utils.Documentos_id))
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles btn_enviar.Click
+    Private Sub btn_enviar_Click(sender As Object, e As EventArgs) Handles btn_enviar.Click
 
 
-        Dim PRoceso As New Procesos
+        Dim proceso As New Procesos
         Dim tipoComp As Evdevia.Utils.Documentos_id = Val(Me.cbTipoComprobante.SelectedItem)
         ' Messages from the process are shown to the user through this callback.
-        PRoceso.InutilizarComprobante(Me.txt_timbrado.Text, tipoComp, Me.txt_NroComprobanteDesde.Text, Sub(mensaje) MsgBox(mensaje))
+        proceso.InutilizarComprobante(Me.txt_timbrado.Text, tipoComp, Me.txt_NroComprobanteDesde.Text, Sub(mensaje) MsgBox(mensaje))
     End Sub
 
     Private Sub txt_timbrado_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txt_timbrado.KeyPress

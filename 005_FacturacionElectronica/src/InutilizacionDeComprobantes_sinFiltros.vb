@@ -15,7 +15,7 @@ Public Class InutilizacionDeComprobantes_sinFiltros
         cbTipoComprobante.DataSource = [Enum].GetValues(GetType(Evdevia.Utils.Documentos_id))
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles btn_enviar.Click
+    Private Sub btn_enviar_Click(sender As Object, e As EventArgs) Handles btn_enviar.Click
         InutilizarComprobante()
 
     End Sub
@@ -117,7 +117,7 @@ Public Class InutilizacionDeComprobantes_sinFiltros
 
     End Sub
 
-    Private Sub txt_NroComprobanteDesde_TextChanged(sender As Object, e As EventArgs) Handles txt_NroComprobante.TextChanged
+    Private Sub txt_NroComprobante_TextChanged(sender As Object, e As EventArgs) Handles txt_NroComprobante.TextChanged
 
     End Sub
 
@@ -125,7 +125,7 @@ Public Class InutilizacionDeComprobantes_sinFiltros
     ''' Unlike the send check, an empty field passes here, so the user can leave it blank and fill
     ''' it later.
     ''' </summary>
-    Private Sub txt_NroComprobanteDesde_Validated(sender As Object, e As EventArgs) Handles txt_NroComprobante.Validated
+    Private Sub txt_NroComprobante_Validated(sender As Object, e As EventArgs) Handles txt_NroComprobante.Validated
         If txt_NroComprobante.Text IsNot "" Then
             If txt_NroComprobante.Text.Length <> 13 Then
                 formFacturacionElectronica.Notificar("Favor agregue una numeracion válida")
@@ -137,7 +137,7 @@ Public Class InutilizacionDeComprobantes_sinFiltros
     ''' <summary>
     ''' Up and Down walk the order Limpiar, stamp, document number, Enviar.
     ''' </summary>
-    Private Sub txt_NroComprobanteDesde_KeyDown(sender As Object, e As KeyEventArgs) Handles txt_NroComprobante.KeyDown
+    Private Sub txt_NroComprobante_KeyDown(sender As Object, e As KeyEventArgs) Handles txt_NroComprobante.KeyDown
         Select Case e.KeyCode
             Case Keys.Up
                 txt_timbrado.Focus
@@ -146,7 +146,7 @@ Public Class InutilizacionDeComprobantes_sinFiltros
         End Select
     End Sub
 
-    Private Sub txt_NroComprobanteDesde_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txt_NroComprobante.KeyPress
+    Private Sub txt_NroComprobante_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txt_NroComprobante.KeyPress
         Dim codigoTecla As Short = Asc(e.KeyChar)
         Dim caracteres As Object = "0123456789" & ControlChars.Back & ControlChars.Cr & " *"
         If codigoTecla = 13 Then

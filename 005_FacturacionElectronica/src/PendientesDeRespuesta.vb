@@ -6,10 +6,10 @@ Imports Ws
 
 
 Public Class PendientesDeRespuesta
-    Dim AuxBooleanEnv As Boolean
+    Dim TodoMarcadoEnv As Boolean
     Dim procesos As New Procesos()
 
-    Dim AuxBooleanResp As Boolean
+    Dim TodoMarcadoResp As Boolean
     Sub New()
 
         InitializeComponent()
@@ -33,8 +33,8 @@ Public Class PendientesDeRespuesta
         Call cargarPendientesDeRespuestas()
         Call cargarPendientesDeEnvio()
 
-        AuxBooleanResp = False
-        AuxBooleanEnv = False
+        TodoMarcadoResp = False
+        TodoMarcadoEnv = False
 
         ' From here on, changing a combo reloads its grid, and reloads no longer add a checkbox
         ' column.
@@ -198,43 +198,43 @@ Public Class PendientesDeRespuesta
     ''' </summary>
     Public Function RefreshPendientesEnvio()
         Call cargarPendientesDeEnvio()
-        AuxBooleanEnv = False
+        TodoMarcadoEnv = False
     End Function
 
-    Private Async Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles btn_Enviar_pend_resp.Click
+    Private Async Sub btn_Enviar_pend_resp_Click(sender As System.Object, e As System.EventArgs) Handles btn_Enviar_pend_resp.Click
         btn_Enviar_pend_resp.Enabled = False
         Await PendientesRespuestaAsync()
         btn_Enviar_pend_resp.Enabled = True
     End Sub
 
     ''' <summary>
-    ''' AuxBooleanResp tracks whether the last click marked or unmarked, and the caption shows the
+    ''' TodoMarcadoResp tracks whether the last click marked or unmarked, and the caption shows the
     ''' next action.
     ''' </summary>
-    Private Sub btnMarcarTodo_Click(sender As System.Object, e As System.EventArgs) Handles btnMarcarTodoPendResp.Click
+    Private Sub btnMarcarTodoPendResp_Click(sender As System.Object, e As System.EventArgs) Handles btnMarcarTodoPendResp.Click
 
-        If Not AuxBooleanResp Then
+        If Not TodoMarcadoResp Then
             MarcarDesmarcarTodo(dgvPendientesRespuesta, True)
             btnMarcarTodoPendResp.Text = "Desmarcar Todo"
-            AuxBooleanResp = True
+            TodoMarcadoResp = True
         Else
             MarcarDesmarcarTodo(dgvPendientesRespuesta, False)
             btnMarcarTodoPendResp.Text = "Marcar Todo"
-            AuxBooleanResp = False
+            TodoMarcadoResp = False
         End If
 
 
     End Sub
 
-    Private Sub Button1_Click_1(sender As System.Object, e As System.EventArgs) Handles btnMarcarTodoPendEnv.Click
-        If Not AuxBooleanEnv Then
+    Private Sub btnMarcarTodoPendEnv_Click(sender As System.Object, e As System.EventArgs) Handles btnMarcarTodoPendEnv.Click
+        If Not TodoMarcadoEnv Then
             MarcarDesmarcarTodo(dgvPendientesEnvio, True)
             btnMarcarTodoPendEnv.Text = "Desmarcar Todo"
-            AuxBooleanEnv = True
+            TodoMarcadoEnv = True
         Else
             MarcarDesmarcarTodo(dgvPendientesEnvio, False)
             btnMarcarTodoPendEnv.Text = "Marcar Todo"
-            AuxBooleanEnv = False
+            TodoMarcadoEnv = False
         End If
     End Sub
 
@@ -290,9 +290,9 @@ Public Class PendientesDeRespuesta
     ''' Enter (13) moves on to the next field; other keys are left as they are.
     ''' </summary>
     Private Sub txt_fechaDesde_Resp_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txt_fechaDesde_Resp.KeyPress
-        Dim caracteresPermitidos As Short = Asc(e.KeyChar)
+        Dim codigoTecla As Short = Asc(e.KeyChar)
         Dim permitidos As Object = "/0123456789" & Chr(8) & Chr(13) & " *"
-        If caracteresPermitidos = 13 Then
+        If codigoTecla = 13 Then
             txt_fechaHasta_Resp.Focus()
         End If
     End Sub
@@ -312,9 +312,9 @@ Public Class PendientesDeRespuesta
     End Sub
 
     Private Sub txt_fechaHasta_Resp_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txt_fechaHasta_Resp.KeyPress
-        Dim caracteresPermitidos As Short = Asc(e.KeyChar)
+        Dim codigoTecla As Short = Asc(e.KeyChar)
         Dim permitidos As Object = "/0123456789" & Chr(8) & Chr(13) & " *"
-        If caracteresPermitidos = 13 Then
+        If codigoTecla = 13 Then
             btn_Enviar_pend_resp.Focus()
         End If
     End Sub
@@ -337,9 +337,9 @@ Public Class PendientesDeRespuesta
     End Sub
 
     Private Sub txt_fechaDesde_Env_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txt_fechaDesde_Env.KeyPress
-        Dim caracteresPermitidos As Short = Asc(e.KeyChar)
+        Dim codigoTecla As Short = Asc(e.KeyChar)
         Dim permitidos As Object = "/0123456789" & Chr(8) & Chr(13) & " *"
-        If caracteresPermitidos = 13 Then
+        If codigoTecla = 13 Then
             txt_fechaHasta_Env.Focus()
         End If
     End Sub
@@ -354,9 +354,9 @@ Public Class PendientesDeRespuesta
     End Sub
 
     Private Sub txt_fechaHasta_Env_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txt_fechaHasta_Env.KeyPress
-        Dim caracteresPermitidos As Short = Asc(e.KeyChar)
+        Dim codigoTecla As Short = Asc(e.KeyChar)
         Dim permitidos As Object = "/0123456789" & Chr(8) & Chr(13) & " *"
-        If caracteresPermitidos = 13 Then
+        If codigoTecla = 13 Then
             btn_Enviar_pend_env.Focus()
         End If
     End Sub

@@ -33,7 +33,7 @@ Partial Class formFacturacionElectronica
         Me.ToolStripLabel2 = New System.Windows.Forms.ToolStripLabel()
         Me.ToolStripSeparator5 = New System.Windows.Forms.ToolStripSeparator()
         Me.ConsultasToolStripButton8 = New System.Windows.Forms.ToolStripDropDownButton()
-        Me.CirugiaToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ConsultarComprobantesPendientesDeRespuestaToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ConsultarRUCToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ConsultarPorCDCToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator9 = New System.Windows.Forms.ToolStripSeparator()
@@ -134,7 +134,7 @@ Partial Class formFacturacionElectronica
         Me.ConsultasToolStripButton8.AutoSize = False
         Me.ConsultasToolStripButton8.BackColor = System.Drawing.Color.Transparent
         Me.ConsultasToolStripButton8.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ConsultasToolStripButton8.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CirugiaToolStripMenuItem, Me.ConsultarRUCToolStripMenuItem, Me.ConsultarPorCDCToolStripMenuItem})
+        Me.ConsultasToolStripButton8.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ConsultarComprobantesPendientesDeRespuestaToolStripMenuItem, Me.ConsultarRUCToolStripMenuItem, Me.ConsultarPorCDCToolStripMenuItem})
         Me.ConsultasToolStripButton8.ForeColor = System.Drawing.Color.DimGray
         Me.ConsultasToolStripButton8.Image = CType(resources.GetObject("ConsultasToolStripButton8.Image"), System.Drawing.Image)
         Me.ConsultasToolStripButton8.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
@@ -144,11 +144,11 @@ Partial Class formFacturacionElectronica
         Me.ConsultasToolStripButton8.Text = "Consultas"
         Me.ConsultasToolStripButton8.ToolTipText = "Consultas"
         '
-        'CirugiaToolStripMenuItem
+        'ConsultarComprobantesPendientesDeRespuestaToolStripMenuItem
         '
-        Me.CirugiaToolStripMenuItem.Name = "CirugiaToolStripMenuItem"
-        Me.CirugiaToolStripMenuItem.Size = New System.Drawing.Size(340, 22)
-        Me.CirugiaToolStripMenuItem.Text = "Consultar Comprobantes Pendientes de Respuesta"
+        Me.ConsultarComprobantesPendientesDeRespuestaToolStripMenuItem.Name = "ConsultarComprobantesPendientesDeRespuestaToolStripMenuItem"
+        Me.ConsultarComprobantesPendientesDeRespuestaToolStripMenuItem.Size = New System.Drawing.Size(340, 22)
+        Me.ConsultarComprobantesPendientesDeRespuestaToolStripMenuItem.Text = "Consultar Comprobantes Pendientes de Respuesta"
         '
         'ConsultarRUCToolStripMenuItem
         '
@@ -383,7 +383,7 @@ Partial Class formFacturacionElectronica
     Friend WithEvents ToolStripLabel2 As ToolStripLabel
     Friend WithEvents ToolStripSeparator5 As ToolStripSeparator
     Friend WithEvents ConsultasToolStripButton8 As ToolStripDropDownButton
-    Friend WithEvents CirugiaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ConsultarComprobantesPendientesDeRespuestaToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents ConsultarRUCToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents ConsultarPorCDCToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents ToolStripSeparator9 As ToolStripSeparator

@@ -15,7 +15,7 @@ Public Class formFacturacionElectronica
 #Region "Inicio FE"
     Sub New(_IntegradoElrivo As Boolean, Optional _ConsultaAutomatica As Boolean = False)
         InitializeComponent()
-        mensaje = NotifyIcon1
+        notificador = NotifyIcon1
         boolConsultaAutomatica = _ConsultaAutomatica
         boolEnEjecucion = If(_ConsultaAutomatica = True, False, True)
 
@@ -144,17 +144,17 @@ Public Class formFacturacionElectronica
         End If
     End Sub
 
-    Private Shared mensaje As NotifyIcon
+    Private Shared notificador As NotifyIcon
     ''' <summary>
     ''' This needs an instance to have been built first, because the constructor is what assigns the
     ''' shared NotifyIcon.
     ''' </summary>
     Public Shared Sub Notificar(msg As String)
-        mensaje.ShowBalloonTip(3000, "Dalnolix", msg, ToolTipIcon.Info)
+        notificador.ShowBalloonTip(3000, "Dalnolix", msg, ToolTipIcon.Info)
     End Sub
 
 
-    Private Sub CirugiaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CirugiaToolStripMenuItem.Click
+    Private Sub ConsultarComprobantesPendientesDeRespuestaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ConsultarComprobantesPendientesDeRespuestaToolStripMenuItem.Click
         Dim ff As New PendientesDeRespuesta
         AbreForm(ff)
     End Sub
