@@ -64,9 +64,7 @@ Public Class BuscadoresGrilla
 #End Region
     Public Sub Configuraciones()
         Dim ExeAssembly As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
-        Dim archivo = ExeAssembly.Location
-        Dim appPath As String = archivo
-        appPath = IO.Path.GetDirectoryName(archivo)
+        Dim appPath As String = IO.Path.GetDirectoryName(ExeAssembly.Location)
         Dim ConfigFile As New IO.FileInfo(appPath & "\ElriVo.xml")
 
         Dim configDoc As New XmlDocument()
@@ -97,9 +95,7 @@ Public Class BuscadoresGrilla
         End If
 
         Dim ExeAssembly As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
-        Dim archivo = ExeAssembly.Location
-        Dim appPath As String = archivo
-        appPath = IO.Path.GetDirectoryName(archivo)
+        Dim appPath As String = IO.Path.GetDirectoryName(ExeAssembly.Location)
         Dim ConfigFile As New IO.FileInfo(appPath & "\ElriVo.xml")
 
         Dim configDoc As New XmlDocument()
@@ -332,7 +328,7 @@ Public Class BuscadoresGrilla
         Dg.AllowSorting = False
         ' 90 is reserved width. Codigo and each visible extra field add 150, and Descripcion takes
         ' the rest. With two extra fields on a 1000-wide form, Acum is 540 and Descripcion is 460.
-        Dim Acum As Integer = 90 + 0
+        Dim Acum As Integer = 90
         Dim CodigoCol As New DataGridTextBoxColumn
         With CodigoCol
             .MappingName = "CODIGO"
@@ -404,7 +400,7 @@ Public Class BuscadoresGrilla
         With DescripcionCol
             .MappingName = "DESCRIPCION"
             .HeaderText = "Descripción"
-            .Width = Me.Width - Acum + 0
+            .Width = Me.Width - Acum
         End With
 
         ' This Add order defines the indexes read through dgResultado(row, n) throughout the form.

@@ -52,8 +52,7 @@ Public Class CancelacionDeComprobantes_CDC
 
     Private Sub txt_FechaHasta_KeyPress(sender As Object, e As KeyPressEventArgs)
 
-        Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
-        Dim lista As Object = "/0123456789" & Chr(8) & Chr(Keys.Enter) & " *"
+        Dim KeyAscii As Short = Asc(e.KeyChar)
 
         ' Enter moves focus on to the document number box.
         If KeyAscii = Keys.Enter Then
@@ -63,9 +62,9 @@ Public Class CancelacionDeComprobantes_CDC
 
     Private Sub txt_FechaHasta_KeyDown(sender As Object, e As KeyEventArgs)
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 btn_limpiar.Focus()
-            Case 40
+            Case Keys.Down
                 txt_NroComprobante.Focus()
         End Select
     End Sub
@@ -75,13 +74,13 @@ Public Class CancelacionDeComprobantes_CDC
     End Sub
 
     ''' <summary>
-    ''' Key codes 38 and 40 are Up and Down, moving to Limpiar and Enviar.
+    ''' Up and Down move to Limpiar and Enviar.
     ''' </summary>
     Private Sub txt_NroComprobante_KeyDown(sender As Object, e As KeyEventArgs) Handles txt_NroComprobante.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 btn_limpiar.Focus()
-            Case 40
+            Case Keys.Down
                 btn_enviar.Focus()
         End Select
     End Sub

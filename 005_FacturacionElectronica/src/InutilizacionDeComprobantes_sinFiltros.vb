@@ -58,7 +58,7 @@ Public Class InutilizacionDeComprobantes_sinFiltros
         Dim procesos As New Procesos
         ' SelectedItem holds a Documentos_id value because the combo's DataSource is that enum's
         ' value list.
-        Dim tipoComprobante As Evdevia.Utils.Documentos_id = Val(DirectCast(cbTipoComprobante.SelectedItem, Evdevia.Utils.Documentos_id))
+        Dim tipoComprobante As Evdevia.Utils.Documentos_id = DirectCast(cbTipoComprobante.SelectedItem, Evdevia.Utils.Documentos_id)
         ' Both inserts rely on the exact 13-character length checked above. The second index
         ' counts the first dash, so the order matters: "0010010000123" becomes "001-0010000123",
         ' then "001-001-0000123".
