@@ -66,7 +66,6 @@ Public Class CancelacionDeComprobantes
 
     Private Sub txt_FechaHasta_KeyPress(sender As Object, e As KeyPressEventArgs)
         Dim AsciiCode As Short = Asc(e.KeyChar)
-        Dim Validchars As Object = "/0123456789" & Chr(&H8) & Chr(&HD) & Chr(32) & "*"
         If AsciiCode = 13 Then
             txt_CDC.Focus()
         End If
@@ -103,7 +102,6 @@ Public Class CancelacionDeComprobantes
     Private Sub txt_CDC_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txt_CDC.KeyPress
 
         Dim AsciiCode As Short = Asc(e.KeyChar)
-        Dim Validchars As Object = "0123456789" & Chr(&H8) & Chr(&HD) & Chr(32) & "*"
         ' Enter (code 13) moves focus to Enviar, so a second Enter presses it and opens the
         ' confirmation.
         If AsciiCode = 13 Then

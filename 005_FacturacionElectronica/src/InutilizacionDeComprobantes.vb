@@ -34,7 +34,6 @@ Public Class InutilizacionDeComprobantes
 
     Private Sub txt_timbrado_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txt_timbrado.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
-        Dim InValid As Object = "0123456789" & vbBack & vbCr & " *"
         ' Enter moves focus to the next field, so the form can be filled from the keyboard.
         If KeyAscii = 13 Then
             Me.txt_NroComprobanteDesde.Focus()
@@ -62,7 +61,6 @@ Public Class InutilizacionDeComprobantes
 
     Private Sub txt_NroComprobanteHasta_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txt_NroComprobanteHasta.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
-        Dim InValid As Object = "0123456789" & vbBack & vbCr & " *"
         If KeyAscii = 13 Then
             Me.btn_enviar.Focus()
         End If
@@ -134,7 +132,6 @@ Public Class InutilizacionDeComprobantes
 
     Private Sub txt_NroComprobanteDesde_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txt_NroComprobanteDesde.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
-        Dim InValid As Object = "0123456789" & vbBack & vbCr & " *"
         If KeyAscii = 13 Then
             Me.txt_NroComprobanteHasta.Focus()
         End If

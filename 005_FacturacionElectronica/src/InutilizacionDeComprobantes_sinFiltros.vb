@@ -76,7 +76,6 @@ Public Class InutilizacionDeComprobantes_sinFiltros
 
     Private Sub txt_timbrado_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txt_timbrado.KeyPress
         Dim codigoTecla As Short = Asc(e.KeyChar)
-        Dim caracteres As Object = "0123456789" & ControlChars.Back & ControlChars.Cr & " *"
         ' Enter only moves focus forward to the document number.
         If codigoTecla = 13 Then
             txt_NroComprobante.Focus
@@ -103,7 +102,6 @@ Public Class InutilizacionDeComprobantes_sinFiltros
 
     Private Sub txt_NroComprobanteHasta_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim codigoTecla As Short = Asc(e.KeyChar)
-        Dim caracteres As Object = "0123456789" & ControlChars.Back & ControlChars.Cr & " *"
         If codigoTecla = 13 Then
             btn_enviar.Focus
         End If
@@ -148,7 +146,6 @@ Public Class InutilizacionDeComprobantes_sinFiltros
 
     Private Sub txt_NroComprobante_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txt_NroComprobante.KeyPress
         Dim codigoTecla As Short = Asc(e.KeyChar)
-        Dim caracteres As Object = "0123456789" & ControlChars.Back & ControlChars.Cr & " *"
         If codigoTecla = 13 Then
             btn_enviar.Focus
         End If

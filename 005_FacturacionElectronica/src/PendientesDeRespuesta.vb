@@ -291,7 +291,6 @@ Public Class PendientesDeRespuesta
     ''' </summary>
     Private Sub txt_fechaDesde_Resp_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txt_fechaDesde_Resp.KeyPress
         Dim codigoTecla As Short = Asc(e.KeyChar)
-        Dim permitidos As Object = "/0123456789" & Chr(8) & Chr(13) & " *"
         If codigoTecla = 13 Then
             txt_fechaHasta_Resp.Focus()
         End If
@@ -313,7 +312,6 @@ Public Class PendientesDeRespuesta
 
     Private Sub txt_fechaHasta_Resp_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txt_fechaHasta_Resp.KeyPress
         Dim codigoTecla As Short = Asc(e.KeyChar)
-        Dim permitidos As Object = "/0123456789" & Chr(8) & Chr(13) & " *"
         If codigoTecla = 13 Then
             btn_Enviar_pend_resp.Focus()
         End If
@@ -338,7 +336,6 @@ Public Class PendientesDeRespuesta
 
     Private Sub txt_fechaDesde_Env_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txt_fechaDesde_Env.KeyPress
         Dim codigoTecla As Short = Asc(e.KeyChar)
-        Dim permitidos As Object = "/0123456789" & Chr(8) & Chr(13) & " *"
         If codigoTecla = 13 Then
             txt_fechaHasta_Env.Focus()
         End If
@@ -355,7 +352,6 @@ Public Class PendientesDeRespuesta
 
     Private Sub txt_fechaHasta_Env_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txt_fechaHasta_Env.KeyPress
         Dim codigoTecla As Short = Asc(e.KeyChar)
-        Dim permitidos As Object = "/0123456789" & Chr(8) & Chr(13) & " *"
         If codigoTecla = 13 Then
             btn_Enviar_pend_env.Focus()
         End If
@@ -366,7 +362,6 @@ Public Class PendientesDeRespuesta
     ''' </summary>
     Async Function PendientesRespuestaAsync() As Task
 
-        Dim mensajeProceso = ""
         Dim actualizarLog As Action(Of String) = Sub(mensaje)
                                                      log_PendientesRespuesta.AppendText(mensaje)
                                                  End Sub
@@ -381,7 +376,6 @@ Public Class PendientesDeRespuesta
     ''' </summary>
     Async Function EnvioPendientesAsync() As Task
 
-        Dim mensajeProceso = ""
         Dim actualizarLog As Action(Of String) = Sub(mensaje)
                                                      log_PendientesEnvio.AppendText(mensaje)
                                                  End Sub
