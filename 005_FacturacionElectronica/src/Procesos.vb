@@ -283,17 +283,17 @@ Public Class Procesos
             funcion = New Funcion.Funcion
             ' The API base URL is read from VENTASCONFIG on every call.
             Dim url As String = funcion.ExecuteScalar("SELECT URL_API FROM VENTASCONFIG")
-            Using _HttpClient As HttpClient = New System.Net.Http.HttpClient
-                Dim _client As FE.Client = New FE.Client(url, _HttpClient)
-                Dim value_ As List(Of Esquemas.DEList)
+            Using clienteHttp As HttpClient = New System.Net.Http.HttpClient
+                Dim clienteFE As FE.Client = New FE.Client(url, clienteHttp)
+                Dim documentos As List(Of Esquemas.DEList)
                 ' The type is compared in upper case, so "Factura" and "FACTURA" both match. Any other
                 ' type sends no query.
                 If tipocomprobante.ToUpper = "FACTURA" Then
-                    value_ = (Await _client.ConsultarFacturaAsync(codigo)).DE_List
+                    documentos = (Await clienteFE.ConsultarFacturaAsync(codigo)).DE_List
                 ElseIf tipocomprobante.ToUpper = "NOTACREDITO" Then
-                    value_ = (Await _client.ConsultarNotaCreditoAsync(codigo)).DE_List
+                    documentos = (Await clienteFE.ConsultarNotaCreditoAsync(codigo)).DE_List
                 ElseIf tipocomprobante.ToUpper = "NOTAREMISION" Then
-                    value_ = (Await _client.ConsultarNotaRemisionAsync(codigo)).DE_List
+                    documentos = (Await clienteFE.ConsultarNotaRemisionAsync(codigo)).DE_List
                 End If
             End Using
         Catch ex As Exception
